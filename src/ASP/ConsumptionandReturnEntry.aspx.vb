@@ -7,6 +7,7 @@ Namespace ASP
     <Global.System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class cssd_consumptionandreturnentry_aspx
         Inherits Global.CSSD_ConsumptionandReturnEntry
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These three shared fields hold one copy per application domain. The first constructor
