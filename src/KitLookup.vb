@@ -1,8 +1,3 @@
-Imports System.Globalization
-Imports System.Web
-Imports System.Web.Script.Serialization
-Imports Cylaza.Sysatro.CAS.Domain
-
 ''' <summary>Answers the page's Kit field: the kits in stock at outlet ?ou whose name or code contains ?term, as JSON.</summary>
 Public Class CSSD_KitLookup
     Implements IHttpHandler

@@ -1,8 +1,6 @@
 ' STAND-IN for the hospital system's sign-in, which is not part of this page and is not rebuilt here.
 ' A plain form for user code, hospital code and outlet code: it checks no password, stores
 ' Session("UserCode"), Session("HoCode") and Session("OutletCode") and returns to ReturnUrl.
-Imports System.Web
-Imports System.Web.SessionState
 
 Public Class SignInStandIn
     Implements IHttpHandler, IRequiresSessionState

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Net
-Imports System.Text.RegularExpressions
-
 ''' <summary>Drives the started site as a browser without scripts does: cookies, GET, and POST back with the form's fields.</summary>
 Public Class Browser
     Public Shared ReadOnly Site As String = "http://127.0.0.1:" & If(Environment.GetEnvironmentVariable("HTTP_PORT"), "8080")

@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Text.RegularExpressions
-
 ''' <summary>The page's jobs, through the started site over HTTP.</summary>
 <TestFixture>
 Public Class PageTests

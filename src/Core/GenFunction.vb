@@ -1,9 +1,3 @@
-Imports System.Globalization
-Imports System.IO
-Imports System.Web
-Imports System.Web.Configuration
-Imports System.Web.UI
-
 Namespace Cylaza.Sysatro.CAS.Core
     ''' <summary>The page's shared helpers: sign-in check, client scripts, dates and the log file.</summary>
     Public Class GenFunction

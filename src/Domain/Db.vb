@@ -1,6 +1,3 @@
-Imports System.Configuration
-Imports Npgsql
-
 Namespace Cylaza.Sysatro.CAS.Domain
     ''' <summary>The database that the connection string "CSSD" names. Values go in as parameters @p0, @p1, … in order.</summary>
     Friend Module Db

@@ -1,5 +1,3 @@
-Imports Npgsql
-
 Namespace Cylaza.Sysatro.CAS.Domain
     ''' <summary>Sterile kits: a kit's stock row comes from its production document (the row's doc no is the
     ''' document's), whose lines name each component's own stock row and its quantity per kit.</summary>

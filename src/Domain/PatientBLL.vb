@@ -1,6 +1,3 @@
-Imports System.Text
-Imports Cylaza.Sysatro.CAS.Core
-
 Namespace Cylaza.Sysatro.CAS.Domain
     ''' <summary>Patients, searched by the fields the page passes; each field is a column of the patient table.</summary>
     Public Class PatientBLL
