@@ -29,7 +29,7 @@ Public Class PageTests
         Return b.PostBack(html, changes, button:="btSave", buttonValue:="Save[Alt+S]")
     End Function
 
-    Private Shared Function Stock(ByVal itemCode As String) As Decimal
+    Friend Shared Function Stock(ByVal itemCode As String) As Decimal
         Return Db.Query("SELECT itn_qty FROM stock WHERE ou_code = 'OU01' AND it_code = @p0", itemCode).Rows(0)(0)
     End Function
 

@@ -73,14 +73,13 @@ Public Class RuleTests
 
     <Test>
     Public Sub SaveReturn_MovesStockInOneDocument_AndRefusesShortStock()
-        Dim stock = Function(item As String) CDec(Db.Query("SELECT itn_qty FROM stock WHERE ou_code = 'OU01' AND it_code = @p0", item).Rows(0)(0))
-        Dim before() As Decimal = {stock("KIT001"), stock("INS001"), stock("INS002"), stock("CON001")}
+        Dim before() As Decimal = {PageTests.Stock("KIT001"), PageTests.Stock("INS001"), PageTests.Stock("INS002"), PageTests.Stock("CON001")}
         Dim lastDoc As Integer = Db.Query("SELECT COALESCE(MAX(cr_docno), 0) FROM cssd_return WHERE ou_code = 'OU01' AND fy_code = '2026-27'").Rows(0)(0)
         Assert.IsTrue(New MedProductionBLL().SaveReturn(Document(1)))
-        Assert.AreEqual({before(0) - 1, before(1) + 2, before(2) + 1, before(3)}, {stock("KIT001"), stock("INS001"), stock("INS002"), stock("CON001")})
+        Assert.AreEqual({before(0) - 1, before(1) + 2, before(2) + 1, before(3)}, {PageTests.Stock("KIT001"), PageTests.Stock("INS001"), PageTests.Stock("INS002"), PageTests.Stock("CON001")})
         Assert.AreEqual(3, Db.Query("SELECT COUNT(*) FROM cssd_return_line WHERE ou_code = 'OU01' AND fy_code = '2026-27' AND cr_docno = @p0", lastDoc + 1).Rows(0)(0))
         Dim unchanged As String = State()
-        Assert.IsFalse(New MedProductionBLL().SaveReturn(Document(stock("KIT001") + 1)))
+        Assert.IsFalse(New MedProductionBLL().SaveReturn(Document(PageTests.Stock("KIT001") + 1)))
         Assert.AreEqual(unchanged, State())
     End Sub
 End Class
