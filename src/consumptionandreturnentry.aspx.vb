@@ -206,6 +206,7 @@ Public Class CSSD_ConsumptionandReturnEntry
             End If
         Catch ex As Exception
             genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            genFun.RunScript(Me, "ShowError('Warning','Patient search failed')", False)
             DT.Dispose()
         End Try
         Return Nothing
@@ -243,7 +244,7 @@ Public Class CSSD_ConsumptionandReturnEntry
     End Sub
     Protected Sub btSave_Click(sender As Object, e As EventArgs) Handles btSave.Click
         If Len(hidpatientid.Value) > 0 Then
-            If Val(txtQty.Value.Trim) <> 0 Then
+            If Val(txtQty.Value.Trim) > 0 Then
                 SaveIssue()
             Else
                 _genFun.RunScript(Me, "ShowError('Warning','Enter Master Quantity')", False)
@@ -261,42 +262,44 @@ Public Class CSSD_ConsumptionandReturnEntry
             Dim KitObject As New MedProductionDto()
             Dim txtdocDate As String
             Dim txtExpDate As String
+            Dim DTItems As DataTable = New MedProductionBLL().GetSubItemsForKit(hidKitCode.Value, hidoucode.Value, CStr(Val(txtQty.Value)), "", hiddocno.Value)
             For Each item As RepeaterItem In RptKitDetails.Items
-                If DirectCast(item.FindControl("hiditemtype"), HtmlInputHidden).Value = "Y" Then
+                Dim row As DataRow = DTItems.Rows(item.ItemIndex)
+                If row("itemtype") = "Y" Then
                     Dim obj As New MedIngredientsDto
-                    obj.BatchNo = DirectCast(item.FindControl("hidBatchCode"), HtmlInputHidden).Value
+                    obj.BatchNo = row("batch")
                     txtdocDate = Left(Trim(DirectCast(item.FindControl("hidDocDt"), HtmlInputHidden).Value), 10)
                     If _genFun.ConvertToDate(txtdocDate, obj.DocDate, "dd/MM/yyyy") = False Then
                         _genFun.RunScript(Me, "ShowError('Warning','Invalid item document date')", False)
                         Exit Sub
                     End If
-                    obj.DocNo = DirectCast(item.FindControl("hidDocNo"), HtmlInputHidden).Value
-                    obj.DocType = DirectCast(item.FindControl("hidDocType"), HtmlInputHidden).Value
+                    obj.DocNo = row("docno")
+                    obj.DocType = row("doctype")
                     txtExpDate = Left(Trim(DirectCast(item.FindControl("hidExpDate"), HtmlInputHidden).Value), 10)
                     If _genFun.ConvertToDate(txtExpDate, obj.ExpiryDate, "dd/MM/yyyy") = False Then
                         _genFun.RunScript(Me, "ShowError('Warning','Invalid item expiry')", False)
                         Exit Sub
                     End If
-                    obj.IngredientMedCode = DirectCast(item.FindControl("hidItemCode"), HtmlInputHidden).Value
-                    obj.ItscSlno = DirectCast(item.FindControl("hidItcSlno"), HtmlInputHidden).Value
-                    obj.Mrp = DirectCast(item.FindControl("hidmrp"), HtmlInputHidden).Value
-                    obj.MrpType = DirectCast(item.FindControl("hidmrptype"), HtmlInputHidden).Value
-                    obj.OriginalMrp = IIf(DirectCast(item.FindControl("hidorgmrp"), HtmlInputHidden).Value = "", 0, DirectCast(item.FindControl("hidorgmrp"), HtmlInputHidden).Value)
-                    obj.Pack = DirectCast(item.FindControl("hidpack"), HtmlInputHidden).Value
-                    obj.PurchaseType = DirectCast(item.FindControl("hidpurtype"), HtmlInputHidden).Value
-                    obj.Qoh = DirectCast(item.FindControl("hidBQty"), HtmlInputHidden).Value
-                    obj.Quantity = DirectCast(item.FindControl("hidQty"), HtmlInputHidden).Value
-                    obj.Rate = DirectCast(item.FindControl("hidprate"), HtmlInputHidden).Value
-                    obj.Stockable = DirectCast(item.FindControl("hidstockable"), HtmlInputHidden).Value
-                    obj.Strip = DirectCast(item.FindControl("hidstrip"), HtmlInputHidden).Value
-                    obj.SupplierCode = DirectCast(item.FindControl("hidsupcode"), HtmlInputHidden).Value
-                    obj.TaxCode = DirectCast(item.FindControl("hidtaxcode"), HtmlInputHidden).Value
-                    obj.Txnsalper = DirectCast(item.FindControl("hidtxnsalper"), HtmlInputHidden).Value
+                    obj.IngredientMedCode = row("medicinecode")
+                    obj.ItscSlno = row("itc_slno")
+                    obj.Mrp = row("mrp")
+                    obj.MrpType = row("mrptype").ToString()
+                    obj.OriginalMrp = IIf(IsDBNull(row("itn_originalmrp")), 0, row("itn_originalmrp"))
+                    obj.Pack = row("pack")
+                    obj.PurchaseType = row("purchasetype").ToString()
+                    obj.Qoh = row("itn_qty")
+                    obj.Quantity = row("qty")
+                    obj.Rate = row("rate")
+                    obj.Stockable = row("stockable")
+                    obj.Strip = row("strip")
+                    obj.SupplierCode = row("suppliercode").ToString()
+                    obj.TaxCode = row("taxcode")
+                    obj.Txnsalper = row("txn_salper")
                     obj.UserCode = Session("UserCode")
                     obj.MultiHospitalCode = Session("HoCode")
 
-                    If DirectCast(item.FindControl("hiditemtype"), HtmlInputHidden).Value <> "" Then
-                        If DirectCast(item.FindControl("hiditemtype"), HtmlInputHidden).Value = "Y" Then
+                    If row("itemtype") <> "" Then
+                        If row("itemtype") = "Y" Then
                             obj.Returnable = True
                         Else
                             obj.Returnable = False
@@ -370,6 +373,7 @@ Public Class CSSD_ConsumptionandReturnEntry
             End If
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Warning','Data Not Saved')", False)
         End Try
 
 

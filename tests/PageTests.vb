@@ -112,11 +112,18 @@ Public Class PageTests
         Dim loaded As String = Load(b, "suture", "1")
         Assert.AreEqual({"Enter Master Quantity"}, Browser.Messages(Save(b, loaded, New Dictionary(Of String, String) From {{"txtQty", ""}})))
         Dim before() As Decimal = {Stock("KIT002"), Stock("INS003"), Stock("INS002"), Stock("CON002")}
+        Assert.AreEqual({"Enter Master Quantity"}, Browser.Messages(Save(b, loaded, New Dictionary(Of String, String) From {{"txtQty", "-1"}})))
         Assert.AreEqual({"Data Saved Successfully"}, Browser.Messages(Save(b, loaded)))
         Assert.AreEqual({before(0) - 1, before(1) + 1, before(2) + 1, before(3)}, {Stock("KIT002"), Stock("INS003"), Stock("INS002"), Stock("CON002")})
         Dim lines As DataTable = Db.Query("SELECT l.it_code, l.crl_qty, l.crl_returnable FROM cssd_return r JOIN cssd_return_line l USING (ou_code, fy_code, cr_docno)" &
                                           " WHERE r.cr_docno = (SELECT MAX(cr_docno) FROM cssd_return) AND r.ptno = 'PT000002' ORDER BY l.crl_slno")
         Assert.AreEqual({"INS003 1 Y", "INS002 1 Y", "KIT002 1 N"}, lines.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & r(1) & " " & r(2)).ToArray())
+        ' Loaded for 2, saved for 1, with a row's quantity and price and the gauze's returnable mark changed in the posted form.
+        Dim kitBefore() As Decimal = {Stock("KIT001"), Stock("INS001"), Stock("CON001")}
+        Dim changed As New Dictionary(Of String, String) From {{"txtQty", "1"}, {"RptKitDetails$ctl01$hidQty", "50"}, {"RptKitDetails$ctl01$hidmrp", "0"}, {"RptKitDetails$ctl03$hiditemtype", "Y"}}
+        Assert.AreEqual({"Data Saved Successfully"}, Browser.Messages(Save(b, Load(b, "dressing", "2"), changed)))
+        Assert.AreEqual({kitBefore(0) - 1, kitBefore(1) + 2, kitBefore(2)}, {Stock("KIT001"), Stock("INS001"), Stock("CON001")})
+        Assert.AreEqual(500, Db.Query("SELECT crl_amount FROM cssd_return_line WHERE cr_docno = (SELECT MAX(cr_docno) FROM cssd_return) AND it_code = 'INS001'").Rows(0)(0))
     End Sub
 
     <Test>
@@ -125,8 +132,7 @@ Public Class PageTests
         Dim before As Integer = If(File.Exists(log), File.ReadAllLines(log).Length, 0)
         Dim b As New Browser()
         Dim loaded As String = Load(b, "dressing", "1")
-        Dim rowQty As String = Browser.Fields(loaded).Keys.First(Function(k) k.StartsWith("RptKitDetails$") AndAlso k.EndsWith("$hidQty"))
-        CollectionAssert.IsEmpty(Browser.Messages(Save(b, loaded, New Dictionary(Of String, String) From {{rowQty, "four"}})))
+        Assert.AreEqual({"Data Not Saved"}, Browser.Messages(Save(b, loaded, New Dictionary(Of String, String) From {{"hidpatientid", "PT999999"}})))
         StringAssert.Contains("Method : SaveIssue", File.ReadAllLines(log).Skip(before).Single())
     End Sub
 End Class
