@@ -112,9 +112,8 @@ Namespace ASP
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control2() As HtmlHead
             Dim __ctrl As New HtmlHead("head")
-            Dim __meta As HtmlMeta = Me.__BuildControl__control3()
             Dim __parser As IParserAccessor = __ctrl
-            __parser.AddParsedSubObject(__meta)
+            __parser.AddParsedSubObject(Me.__BuildControl__control3())
             __parser.AddParsedSubObject(Me.__BuildControl__control4())
             __parser.AddParsedSubObject(Me.__BuildControl__control5())
             __parser.AddParsedSubObject(Me.__BuildControl__control6())
@@ -1280,9 +1279,8 @@ Namespace ASP
             ' control30 and the closing </tr> from control58. Parsed objects render in the order
             ' they are added, so moving any literal or hidden field here breaks the row's cell
             ' structure.
-            Dim __first As DataBoundLiteralControl = Me.__BuildControl__control30()
             Dim __parser As IParserAccessor = __ctrl
-            __parser.AddParsedSubObject(__first)
+            __parser.AddParsedSubObject(Me.__BuildControl__control30())
             __parser.AddParsedSubObject(Me.__BuildControl__control31())
             __parser.AddParsedSubObject(Me.__BuildControl__control32())
             __parser.AddParsedSubObject(Me.__BuildControl__control33())
